@@ -1,0 +1,4 @@
+Module Module1
+    Public strCriteriaString As String = ""
+
+End Module
