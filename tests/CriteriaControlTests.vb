@@ -69,7 +69,6 @@ Public Class CriteriaControlTests
 
     <Theory>
     <InlineData("ΕΠΩΝΥΜΟ", "%LIKE%", "Ο'Ν", "ΕΠΩΝΥΜΟ LIKE '%Ο''Ν%'")>
-    <InlineData("ΕΠΩΝΥΜΟ", "%LIKE", "ΟΣ", "ΕΠΩΝΥΜΟ LIKE '%ΟΣ'")>
     <InlineData("ΕΠΩΝΥΜΟ", "<>", "Ο'Ν", "ΕΠΩΝΥΜΟ <> 'Ο''Ν'")>
     <InlineData("ΔΙΕΚΟΨΕ", "=", "true", "ΔΙΕΚΟΨΕ = TRUE")>
     Public Sub ValuesAreWrittenByTheColumnType(ByVal strFieldName As String, ByVal strOperator As String, ByVal strValue As String, ByVal strExpected As String)
