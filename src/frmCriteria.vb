@@ -63,7 +63,6 @@ Public Class frmCriteria
         Item.Operator = "="
         Item.Value = "FALSE"
         arrl.Add(Item)
-        Item = New CriteriaControl.CriteriaControl.CriteriaArrayListItem
         CriteriaControl1.CriteriaArrayList = arrl
     End Sub
 
